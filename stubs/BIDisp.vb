@@ -32,52 +32,13 @@ Namespace Global.AxBIDISPLib
 
         Private m_hDib As Long
         Private m_Picture As Bitmap
-        Private m_Alignment As BIDISPLib.enumAlignment
-        Private m_BorderStyle As BIDISPLib.enumBorderStyle
-        Private m_BorderThickness As BIDISPLib.enumBorderThickness
-        Private m_BorderColor As Color = Color.Black
 
         Public Property OcxState As AxHost.State
 
         Public Property Alignment As BIDISPLib.enumAlignment
-            Get
-                Return m_Alignment
-            End Get
-            Set(ByVal value As BIDISPLib.enumAlignment)
-                m_Alignment = value
-                Invalidate()
-            End Set
-        End Property
-
         Public Property BorderStyle As BIDISPLib.enumBorderStyle
-            Get
-                Return m_BorderStyle
-            End Get
-            Set(ByVal value As BIDISPLib.enumBorderStyle)
-                m_BorderStyle = value
-                Invalidate()
-            End Set
-        End Property
-
         Public Property BorderThickness As BIDISPLib.enumBorderThickness
-            Get
-                Return m_BorderThickness
-            End Get
-            Set(ByVal value As BIDISPLib.enumBorderThickness)
-                m_BorderThickness = value
-                Invalidate()
-            End Set
-        End Property
-
-        Public Property BorderColor As Color
-            Get
-                Return m_BorderColor
-            End Get
-            Set(ByVal value As Color)
-                m_BorderColor = value
-                Invalidate()
-            End Set
-        End Property
+        Public Property BorderColor As Color = Color.Black
 
         ' The address of a packed DIB: a BITMAPINFOHEADER, its colour table, then bottom-up rows
         ' padded to 4 bytes. It is read into a bitmap by prefixing a BMP file header.
@@ -118,15 +79,15 @@ Namespace Global.AxBIDISPLib
             MyBase.OnPaint(e)
             If m_Picture IsNot Nothing Then
                 Dim x As Integer = 0, y As Integer = 0
-                If m_Alignment = BIDISPLib.enumAlignment.alignCENTER Then
+                If Alignment = BIDISPLib.enumAlignment.alignCENTER Then
                     x = (Width - m_Picture.Width) \ 2
                     y = (Height - m_Picture.Height) \ 2
                 End If
                 e.Graphics.DrawImageUnscaled(m_Picture, x, y)
             End If
-            If m_BorderStyle = BIDISPLib.enumBorderStyle.styleSINGLE Then
-                Using pen As New Pen(m_BorderColor)
-                    For i As Integer = 0 To m_BorderThickness - 1
+            If BorderStyle = BIDISPLib.enumBorderStyle.styleSINGLE Then
+                Using pen As New Pen(BorderColor)
+                    For i As Integer = 0 To BorderThickness - 1
                         e.Graphics.DrawRectangle(pen, i, i, Width - 1 - 2 * i, Height - 1 - 2 * i)
                     Next
                 End Using
