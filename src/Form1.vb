@@ -86,15 +86,18 @@ Public Class Form1
 
             End If
 
-            ' Copy the bytes from the array into the allocated memory
-            Marshal.Copy(tmpBuffer, 0, ptrDIB, cbBuff)
+            Try
+                ' Copy the bytes from the array into the allocated memory
+                Marshal.Copy(tmpBuffer, 0, ptrDIB, cbBuff)
 
-            ' Create an instance of the BITiffCtrl from built-in OCX
-            ' Use late binding to load the TIFF file from memory and return the DIB handle
-            DIBHANDLE = CreateObject("BITIFF.BITiffCtrl.1").LoadTiffFromMemory(ptrDIB.ToInt64, 0)
+                ' Create an instance of the BITiffCtrl from built-in OCX
+                ' Use late binding to load the TIFF file from memory and return the DIB handle
+                DIBHANDLE = CreateObject("BITIFF.BITiffCtrl.1").LoadTiffFromMemory(ptrDIB.ToInt64, 0)
 
-            ' Free up the allocated memory and its pointer
-            Marshal.FreeHGlobal(ptrDIB)
+            Finally
+                ' Free up the allocated memory and its pointer
+                Marshal.FreeHGlobal(ptrDIB)
+            End Try
 
             ' A handle of zero or less counts as a failed load. Only a positive handle replaces
             ' the viewer's hDib, so after a failure the image shown before stays on screen.
