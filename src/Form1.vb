@@ -46,7 +46,7 @@ Public Class Form1
         ' Load a TIFF file from memory into a viewer and into a memory block with BITiff.LoadTiffFromMemory()
 
         Dim DIBHANDLE As Long             ' a handle to a memory DIB
-        Dim ptrDIB As IntPtr              ' a pointer to a memory block containing the TIFF file data
+        Dim ptrTiff As IntPtr             ' a pointer to a memory block containing the TIFF file data
         Dim FileDlg As OpenFileDialog = New OpenFileDialog()
 
 
@@ -76,27 +76,27 @@ Public Class Form1
 
             fs.Close()
 
-            ' Allocate the pointer to a memory handle for the memory DIB image data
-            ptrDIB = Marshal.AllocHGlobal(New IntPtr(cbBuff))
+            ' Allocate a memory block for the TIFF file data
+            ptrTiff = Marshal.AllocHGlobal(New IntPtr(cbBuff))
 
-            If ptrDIB = IntPtr.Zero Then
+            If ptrTiff = IntPtr.Zero Then
                 MsgBox("Memory allocation error.", vbOKOnly + vbExclamation)
-                Marshal.FreeHGlobal(ptrDIB)
+                Marshal.FreeHGlobal(ptrTiff)
                 Return
 
             End If
 
             Try
                 ' Copy the bytes from the array into the allocated memory
-                Marshal.Copy(tmpBuffer, 0, ptrDIB, cbBuff)
+                Marshal.Copy(tmpBuffer, 0, ptrTiff, cbBuff)
 
                 ' Create an instance of the BITiffCtrl from built-in OCX
                 ' Use late binding to load the TIFF file from memory and return the DIB handle
-                DIBHANDLE = CreateObject("BITIFF.BITiffCtrl.1").LoadTiffFromMemory(ptrDIB.ToInt64, 0)
+                DIBHANDLE = CreateObject("BITIFF.BITiffCtrl.1").LoadTiffFromMemory(ptrTiff.ToInt64, 0)
 
             Finally
                 ' Free up the allocated memory and its pointer
-                Marshal.FreeHGlobal(ptrDIB)
+                Marshal.FreeHGlobal(ptrTiff)
             End Try
 
             ' A handle of zero or less counts as a failed load. Only a positive handle replaces
